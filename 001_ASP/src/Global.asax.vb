@@ -51,10 +51,10 @@ Public Class global_asax
         Application.Lock()
         ' Only decrement above zero and when Tech_ID is neither of the two excluded values. One
         ' other Tech_ID value resets the count to zero.
-        If Application("CurrentUsers") > 0 And Session("Tech_ID") <> "*TRAINING*" And Session("Tech_ID") <> "!!!@@@WAT_BD^" Then
-            Application("CurrentUsers") = Application("CurrentUsers") - 1
-        ElseIf Session("Tech_ID") = "$#_RDU_%)2Z" Then
+        If Session("Tech_ID") = "$#_RDU_%)2Z" Then
             Application("CurrentUsers") = 0
+        ElseIf Application("CurrentUsers") > 0 And Session("Tech_ID") <> "*TRAINING*" And Session("Tech_ID") <> "!!!@@@WAT_BD^" Then
+            Application("CurrentUsers") = Application("CurrentUsers") - 1
         End If
         Application.UnLock()
     End Sub
