@@ -29,12 +29,8 @@ Public Class global_asax
         Dim errName As String = lastErrorInner.Message
         Dim stackTrace As String = lastErrorInner.StackTrace
         ' ThreadAbortException is what Response.End and Response.Redirect raise, so it is not
-        ' treated as an error and leaves the count unchanged.
+        ' treated as an error. An error leaves the count to Session_End, as the session stays.
         If typeErr = "System.Threading.ThreadAbortException" Then Exit Sub
-        Application.Lock()
-        ' The check keeps the count from going below zero.
-        If Application("CurrentUsers") > 0 Then Application("CurrentUsers") = Application("CurrentUsers") - 1
-        Application.UnLock()
     End Sub
 
     Sub Session_Start(ByVal sender As Object, ByVal e As EventArgs)

@@ -1,6 +1,4 @@
 Imports System.Reflection
-Imports System.Runtime.Serialization
-Imports System.Threading
 Imports System.Web
 Imports System.Web.SessionState
 Imports Xunit
@@ -80,13 +78,11 @@ Public Class GlobalAsaxTests
     End Sub
 
     <Fact>
-    Public Sub ErrorsTakeOneOffExceptThreadAbortAndNeverGoBelowZero()
+    Public Sub ErrorsLeaveTheCountToSessionEnd()
         StartSessions(1)
-        RaiseError(CType(FormatterServices.GetUninitializedObject(GetType(ThreadAbortException)), Exception))
+        RaiseError(New InvalidOperationException())
         Assert.Equal(1, CurrentUsers())
-        RaiseError(New InvalidOperationException())
-        Assert.Equal(0, CurrentUsers())
-        RaiseError(New InvalidOperationException())
+        EndSession(Nothing)
         Assert.Equal(0, CurrentUsers())
     End Sub
 End Class
