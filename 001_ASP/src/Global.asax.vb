@@ -18,7 +18,7 @@ Public Class global_asax
 
     Sub Application_Error(ByVal sender As Object, ByVal e As EventArgs)
         ' Fires when an error occurs
-        Dim LastError As HttpException = CType(Server.GetLastError, HttpException)
+        Dim LastError As Exception = Server.GetLastError
         ' Use the outer exception when there is no inner one.
         Dim lastErrorInner As Exception = LastError
         If Not LastError.InnerException Is Nothing Then
