@@ -2,7 +2,7 @@
 # ./run.sh start: installs, builds and starts the site (see README.md); ./run.sh test: also runs the tests.
 set -e
 cd "$(dirname "$0")"
-site=$PWD/002_part/src
+site=$PWD/WorkOrders/src
 run=$PWD/.run
 export WO_DB=$site/App_Data/WorkOrders.db MAIL_LOG=$run/mail.log
 
@@ -10,7 +10,7 @@ dpkg -s mono-fastcgi-server4 nginx-light sqlite3 python3 curl >/dev/null 2>&1 ||
     apt-get update -qq
     apt-get install -y -qq mono-fastcgi-server4 nginx-light sqlite3 python3 curl
 }
-dotnet build 002_part/src/WorkOrders.csproj
+dotnet build WorkOrders/src/WorkOrders.csproj
 
 stop() {
     [ -f "$run/nginx.pid" ] && nginx -c "$run/nginx.conf" -s stop || true
@@ -40,7 +40,7 @@ curl -sf -o /dev/null --retry 30 --retry-delay 2 --retry-all-errors "http://127.
 
 if [ "$1" = test ]; then
     failed=0
-    dotnet test 001_ASP/tests/AppTests.vbproj || failed=1
-    dotnet test 002_part/tests/WorkOrdersTests.csproj || failed=1
+    dotnet test ASP/tests/AppTests.vbproj || failed=1
+    dotnet test WorkOrders/tests/WorkOrdersTests.csproj || failed=1
     exit $failed
 fi
