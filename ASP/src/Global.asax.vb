@@ -2,7 +2,6 @@ Imports Microsoft.VisualBasic
 Imports System
 Imports System.Web
 Imports System.Web.SessionState
-Imports System.Web.HttpException
 Namespace ASP
 Public Class global_asax
     Inherits System.Web.HttpApplication
@@ -26,8 +25,6 @@ Public Class global_asax
         End If
 
         Dim typeErr As String = lastErrorInner.GetType.ToString
-        Dim errName As String = lastErrorInner.Message
-        Dim stackTrace As String = lastErrorInner.StackTrace
         ' ThreadAbortException is what Response.End and Response.Redirect raise, so it is not
         ' treated as an error. An error leaves the count to Session_End, as the session stays.
         If typeErr = "System.Threading.ThreadAbortException" Then Exit Sub
