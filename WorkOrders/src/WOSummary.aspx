@@ -59,8 +59,8 @@
 </div>
 <div id="AddlBtnDiv" runat="server">
 <asp:Button ID="ButtonAddl" runat="server" Text="Additional" />
-<ajax:RoundedCornersExtender ID="ButtonParts0_RoundedCornersExtender" runat="server" TargetControlID="ButtonAddl" />
-<ajax:DropShadowExtender ID="ButtonParts0_DropShadowExtender" runat="server" TargetControlID="ButtonAddl" />
+<ajax:RoundedCornersExtender ID="ButtonAddl_RoundedCornersExtender" runat="server" TargetControlID="ButtonAddl" />
+<ajax:DropShadowExtender ID="ButtonAddl_DropShadowExtender" runat="server" TargetControlID="ButtonAddl" />
 </div>
 <div id="NoteBtnDiv" runat="server">
 <asp:Button ID="ButtonNotes" runat="server" Text="Notes" />

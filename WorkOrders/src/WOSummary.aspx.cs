@@ -223,13 +223,8 @@ public partial class WOSummary : System.Web.UI.Page, System.Web.SessionState.IRe
         }
     }
 
-    /// <summary>
-    /// These extenders are named after ButtonParts0 but sit beside ButtonAddl. Their
-    /// TargetControlID in the markup decides which button they style, so renaming either side means
-    /// changing both.
-    /// </summary>
-    protected AjaxControlToolkit.RoundedCornersExtender ButtonParts0_RoundedCornersExtender;
-    protected AjaxControlToolkit.DropShadowExtender ButtonParts0_DropShadowExtender;
+    protected AjaxControlToolkit.RoundedCornersExtender ButtonAddl_RoundedCornersExtender;
+    protected AjaxControlToolkit.DropShadowExtender ButtonAddl_DropShadowExtender;
     protected HtmlGenericControl AddlBtnDiv;
 
     private Button _ButtonNotes;
